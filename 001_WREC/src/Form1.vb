@@ -62,9 +62,9 @@ Public Class Form1
     End Sub
 
     Private Sub LBInput_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LBInput.SelectedIndexChanged
-        ' "hh" is a 12-hour clock with no AM/PM mark, so 14:05:09 is stored as "02:05:09". Picking
-        ' the phrase that is already selected raises no event.
-        LBRec.Items.Add(Now.ToString("hh:mm:ss") & " " & LBInput.SelectedItem)
+        ' "HH" is a 24-hour clock, so 14:05:09 is stored as "14:05:09". Picking the phrase that is
+        ' already selected raises no event.
+        LBRec.Items.Add(Now.ToString("HH:mm:ss") & " " & LBInput.SelectedItem)
         LBInput.Visible = False
     End Sub
 
@@ -147,8 +147,8 @@ Public Class Form1
 
     Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
         If Opf.ShowDialog = DialogResult.OK Then
-            ' Keeps only the part after the last backslash, e.g. "C:\data\a.txt" gives "a.txt".
-            Dim Pos As Integer = Opf.FileName.LastIndexOf("\") '取得最後一個「\」的位置
+            ' Keeps only the part after the last directory separator, e.g. "/data/a.txt" gives "a.txt".
+            Dim Pos As Integer = Opf.FileName.LastIndexOf(Path.DirectorySeparatorChar) '取得最後一個目錄分隔字元的位置
             Dim FName As String = Opf.FileName.Substring(Pos + 1) '取得檔案名稱
             Dim tte() As Byte '儲存檔案內容的byte()
             Dim fs As FileStream '檔案的FileStram

@@ -17,7 +17,7 @@ Partial Public Class Form1
 
 #Region "宣告變數"
 
-    Dim AppPath As String = Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+    Dim AppPath As String = Path.GetDirectoryName(New Uri(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase).LocalPath)
     Dim nowTeacher As String
 
 #End Region
@@ -59,9 +59,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub LBInput_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LBInput.SelectedIndexChanged
-        ' "hh" is a 12-hour clock with no AM/PM, so 14:05:09 is stored as "02:05:09 " followed by
-        ' the chosen item.
-        LBRec.Items.Add(Now.ToString("hh:mm:ss") & " " & LBInput.SelectedItem)
+        ' "HH" is a 24-hour clock, so 14:05:09 is stored as "14:05:09 " followed by the chosen item.
+        LBRec.Items.Add(Now.ToString("HH:mm:ss") & " " & LBInput.SelectedItem)
         LBInput.Visible = False
     End Sub
 
