@@ -61,7 +61,6 @@ Public Class JobTests
                         End If
                     Next
                 Next
-                If shown IsNot Nothing Then timer.Stop()
             End Sub
         timer.Start()
         Try
