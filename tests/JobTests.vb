@@ -71,6 +71,17 @@ Public Class JobTests
         Return shown
     End Function
 
+    ' Answers as above while the service can't be reached.
+    Shared Function Offline(action As Action) As String
+        Dim proxy As IWebProxy = WebRequest.DefaultWebProxy
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:9")
+        Try
+            Return Answer(action)
+        Finally
+            WebRequest.DefaultWebProxy = proxy
+        End Try
+    End Function
+
     Shared Function Lines(items As IEnumerable) As String()
         Return items.Cast(Of String)().ToArray()
     End Function
@@ -88,11 +99,13 @@ Public Class JobTests
     End Sub
 
     <Theory>
-    <InlineData(GetType(WREC.Form1))>
-    <InlineData(GetType(SDRec.Form1))>
-    Public Sub StartWithoutTeacherFileSaysSoAndCloses(program As Type)
+    <InlineData(GetType(WREC.Form1), "teacher.txt")>
+    <InlineData(GetType(WREC.Form1), "input.txt")>
+    <InlineData(GetType(SDRec.Form1), "teacher.txt")>
+    <InlineData(GetType(SDRec.Form1), "input.txt")>
+    Public Sub StartWithoutAListFileSaysSoAndCloses(program As Type, missing As String)
         Dim dir As String = Folder()
-        File.Delete(Path.Combine(dir, "teacher.txt"))
+        File.Delete(Path.Combine(dir, missing))
         Dim shown As String = Answer(
             Sub()
                 Try
@@ -190,18 +203,12 @@ Public Class JobTests
         Dim f As Form = Open(program, Folder("a", "b"))
         Assert.Equal("上傳OK!", Answer(Sub() Part(f, upload).PerformClick()))
         Assert.Equal("a<br>b<br>", File.ReadAllText(stored))
-        Dim proxy As IWebProxy = WebRequest.DefaultWebProxy
-        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:9")
-        Try
-            Assert.Equal("上傳失敗!", Answer(Sub() Part(f, upload).PerformClick()))
-        Finally
-            WebRequest.DefaultWebProxy = proxy
-        End Try
+        Assert.Equal("上傳失敗!", Offline(Sub() Part(f, upload).PerformClick()))
         f.Close()
     End Sub
 
     <Fact>
-    Public Sub FileUploadSendsTheBytesUnderTheBareName()
+    Public Sub FileUploadSendsTheBytesUnderTheBareNameOrSaysItFailed()
         Dim dir As String = Folder()
         Dim picked As String = Path.Combine(dir, "up.dat")
         File.WriteAllBytes(picked, {0, 1, 2, 250})
@@ -210,6 +217,7 @@ Public Class JobTests
         Part(f, "Opf").FileName = picked
         Assert.Equal("ok to upfile:up.dat", Answer(Sub() Part(f, "MenuItem4").PerformClick()))
         Assert.Equal(New Byte() {0, 1, 2, 250}, File.ReadAllBytes(Path.Combine(Uploads, "up.dat")))
+        Assert.Equal("upfile fail", Offline(Sub() Part(f, "MenuItem4").PerformClick()))
         f.Close()
     End Sub
 

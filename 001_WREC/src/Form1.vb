@@ -23,9 +23,9 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Startup depends on teacher.txt; without it the form shows a message and the application
-        ' exits.
-        If File.Exists(AppPath & "\teacher.txt") Then
+        ' Startup depends on teacher.txt and input.txt; without either the form shows a message and
+        ' the application exits.
+        If File.Exists(AppPath & "\teacher.txt") AndAlso File.Exists(AppPath & "\input.txt") Then
             ' Code page 950 is Big5; saveRec and loadRec use the same encoding so the files read
             ' back unchanged.
             Dim tr As New StreamReader(AppPath & "\teacher.txt", System.Text.Encoding.GetEncoding(950))
@@ -62,8 +62,7 @@ Public Class Form1
     End Sub
 
     Private Sub LBInput_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LBInput.SelectedIndexChanged
-        ' "HH" is a 24-hour clock, so 14:05:09 is stored as "14:05:09". Picking the phrase that is
-        ' already selected raises no event.
+        ' "HH" is a 24-hour clock, so 14:05:09 is stored as "14:05:09".
         LBRec.Items.Add(Now.ToString("HH:mm:ss") & " " & LBInput.SelectedItem)
         LBInput.Visible = False
     End Sub
@@ -160,12 +159,16 @@ Public Class Form1
             tte = br.ReadBytes(fs.Length) '將所有內容透過ReadBytes()可指定讀取長度的多載function，讀到tte這個array()中
             fs.Close() '將FileStream關閉
             Dim ii As New upRec
-            ' Only a return of 0 counts as success; exceptions from the call are not caught here.
-            If ii.upFile(tte, FName) = 0 Then
-                MsgBox("ok to upfile:" & FName)
-            Else
+            ' Only a return of 0 counts as success; an exception from the call is a failure too.
+            Try
+                If ii.upFile(tte, FName) = 0 Then
+                    MsgBox("ok to upfile:" & FName)
+                Else
+                    MsgBox("upfile fail")
+                End If
+            Catch ex As System.Exception
                 MsgBox("upfile fail")
-            End If
+            End Try
         End If
 
     End Sub

@@ -23,7 +23,7 @@ Partial Public Class Form1
 #End Region
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If File.Exists(AppPath + "\teacher.txt") Then
+        If File.Exists(AppPath + "\teacher.txt") AndAlso File.Exists(AppPath + "\input.txt") Then
             Dim fs As StreamReader = New StreamReader(AppPath + "\teacher.txt", System.Text.Encoding.GetEncoding(950))
             Dim lineRead As String
             Dim fs2 As StreamReader
