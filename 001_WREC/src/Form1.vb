@@ -129,7 +129,7 @@ Public Class Form1
         Application.Exit()
     End Sub
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
-        Dim ii As New upRec
+        Dim svc As New upRec
         Dim allrec As String = ""
         For i As Integer = 0 To LBRec.Items.Count - 1
             ' Entries are joined with "<br>", e.g. "a" and "b" give "a<br>b<br>".
@@ -137,7 +137,7 @@ Public Class Form1
         Next
         Try
             ' Any exception shows the failure message; the returned integer is not checked.
-            ii.upLoad(nowTeacher, allrec)
+            svc.upLoad(nowTeacher, allrec)
             MsgBox("上傳OK!")
         Catch ex As System.Exception
             MsgBox("上傳失敗!")
@@ -149,19 +149,19 @@ Public Class Form1
             ' Keeps only the part after the last directory separator, e.g. "/data/a.txt" gives "a.txt".
             Dim Pos As Integer = Opf.FileName.LastIndexOf(Path.DirectorySeparatorChar) '取得最後一個目錄分隔字元的位置
             Dim FName As String = Opf.FileName.Substring(Pos + 1) '取得檔案名稱
-            Dim tte() As Byte '儲存檔案內容的byte()
+            Dim FData() As Byte '儲存檔案內容的byte()
             Dim fs As FileStream '檔案的FileStram
             fs = New FileStream(Opf.FileName, FileMode.Open, FileAccess.Read) '利用Strem開啟檔案
             Dim br As BinaryReader
             br = New BinaryReader(fs) '將檔案內容載入BinaryReader
             ' fs.Length is narrowed to Integer, so a file of 2 GB or more throws
             ' OverflowException.
-            tte = br.ReadBytes(fs.Length) '將所有內容透過ReadBytes()可指定讀取長度的多載function，讀到tte這個array()中
+            FData = br.ReadBytes(fs.Length) '將所有內容透過ReadBytes()可指定讀取長度的多載function，讀到FData這個array()中
             fs.Close() '將FileStream關閉
-            Dim ii As New upRec
+            Dim svc As New upRec
             ' Only a return of 0 counts as success; an exception from the call is a failure too.
             Try
-                If ii.upFile(tte, FName) = 0 Then
+                If svc.upFile(FData, FName) = 0 Then
                     MsgBox("ok to upfile:" & FName)
                 Else
                     MsgBox("upfile fail")

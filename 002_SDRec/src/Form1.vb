@@ -128,7 +128,7 @@ Partial Public Class Form1
         Dim i As Integer
         Dim content As String
 
-        Dim s As New SDRec.tw.edu.jaltetor.cylerel.upRec
+        Dim svc As New SDRec.tw.edu.jaltetor.cylerel.upRec
         content = ""
         For i = 0 To Me.LBRec.Items.Count - 1
             ' Each entry ends with "<br>", so entries "a" and "b" send "a<br>b<br>".
@@ -137,7 +137,7 @@ Partial Public Class Form1
 
         ' Any exception from the call, network errors included, only shows the failure message.
         Try
-            s.upLoad(nowTeacher, content)
+            svc.upLoad(nowTeacher, content)
             MsgBox("上傳OK!")
         Catch err As Exception
             MsgBox("上傳失敗!")
